@@ -19,7 +19,8 @@ Public Class MusicService
     Private ReadOnly baseUrl As String
     Private ReadOnly streamUrl As String
 
-    ' What each login token keeps, and which track each connected user has on the stream.
+    ' Each login's token, what each token keeps, and which track each connected user has on the stream.
+    Private ReadOnly tokens As New Dictionary(Of String, String)
     Private ReadOnly users As New Dictionary(Of String, UserStore)
     Private ReadOnly streams As New Concurrent.ConcurrentDictionary(Of String, String)
     Private nextId As Integer
@@ -241,7 +242,10 @@ Public Class MusicService
         ElseIf user.@password <> fields("password") Then
             answer = "fail"
         Else
-            answer = Guid.NewGuid.ToString("N") & ";" & user.@name
+            SyncLock tokens
+                If Not tokens.ContainsKey(user.@login) Then tokens(user.@login) = Guid.NewGuid.ToString("N")
+                answer = tokens(user.@login) & ";" & user.@name
+            End SyncLock
         End If
         Reply(e, "text/plain", Text.Encoding.UTF8.GetBytes(answer))
     End Sub

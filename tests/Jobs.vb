@@ -1,0 +1,198 @@
+''' <summary>
+''' One test a job, each through the window as a user works it, on the stand-in music service, in
+''' the order of their names: a later job may build on an earlier one (the login, for one).
+''' </summary>
+<Collection("Program")>
+Public Class Jobs
+
+    Private Shared ReadOnly Property Tree As TreeNodeCollection
+        Get
+            Return Window.TreeView1.Nodes
+        End Get
+    End Property
+
+    Private Shared Sub OpenLatestSongs()
+        OpenNode(Ui(Function() Tree("FastAccess").Nodes("nTopSongs")))
+        WaitFor(Function() Rows().Count = 6)
+    End Sub
+
+    ' Selects a row as a user's click does, and waits for its artist's description.
+    Private Shared Sub SelectRow(index As Integer, artistId As String)
+        Ui(Sub() Window.ListView1.Items(index).Selected = True)
+        WaitFor(Function() Ui(Function() Window.RichTextBoxArtistTitle.Tag = artistId))
+    End Sub
+
+    Private Shared Sub Click(item As MenuItem)
+        Ui(Sub() item.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub Job01_StartConnectsAndShowsTheSpectrum()
+        Dim frm As TITAN.frmMain = Window
+        Assert.True(Field("isConnected"))
+        Assert.True(Ui(Function() frm.TreeView1.Nodes("UserArea").Nodes("Playlists").IsExpanded))
+        Dim view As LibVLCSharp.WinForms.VideoView = Ui(Function() frm.PictureBoxSpectrum.Controls(0))
+        Assert.Same(Field("vlcMediaPlayer"), view.MediaPlayer)
+        Assert.NotEqual(0UI, view.MediaPlayer.XWindow)
+        Assert.Equal(8, Ui(Function() frm.TrackBarValue.Value))
+        Assert.True(IO.Directory.Exists(TITAN.mdlMain.CachFolder))
+        Assert.Equal(TITAN.My.MySettings.Default.DarkTheme, Ui(Function() frm.DarkThemeToolStripMenuItem.Checked))
+    End Sub
+
+    <Fact>
+    Public Sub Job01_NoServerTellsTheUserAndStaysOpen()
+        Dim main As TITAN.frmMain = Window
+        Dim frm As TITAN.frmMain = StartProgram(18943)
+        Dim status As String = WaitFor(Function() frm.Invoke(Function() If(frm.ToolStripStatusLabel2.Text = "", Nothing, frm.ToolStripStatusLabel2.Text)))
+        Assert.StartsWith("Disconnected from the server", status)
+        Assert.True(frm.Invoke(Function() frm.Visible))
+        frm.Invoke(Sub() frm.Close())
+        PointAt(Port)
+    End Sub
+
+    <Fact>
+    Public Sub Job02_LatestSongsListsTracksWithTotalTime()
+        OpenLatestSongs()
+        Assert.Equal("1/Highway Ghost/Copper Road//2026-12-10|2:58", Rows()(0))
+        Assert.Equal("6/Paper Lanterns/Mira Vale//2026-09-20|3:40", Rows()(5))
+        Assert.Equal("TOTAL: TIME - 00:14:23 TRACKS - 6", Ui(Function() Window.ToolStripStatusLabelTimePlay.Text))
+    End Sub
+
+    <Fact>
+    Public Sub Job03_PopularPlaylistsShowIconsAndOpenOnDoubleClick()
+        OpenNode(Ui(Function() Tree("FastAccess").Nodes("nPopularPlayLists")))
+        WaitFor(Function() Rows().Count = 2)
+        Assert.Equal({"Night Drive", "Quiet Hours"}, Rows())
+        Assert.Equal(1, Ui(Function() Window.ListView1.LargeImageList.Images.Count))
+        Assert.Equal(0, Ui(Function() Window.ListView1.Items(1).ImageIndex))
+
+        Ui(Sub() Window.ListView1.Items(0).Selected = True)
+        Fire(Window.ListView1, "OnDoubleClick", EventArgs.Empty)
+        WaitFor(Function() Rows().Count = 3)
+        Assert.Equal("1/Aurora Drive/Northern Lights/Electronic/2026-12-01|3:25", Rows()(0))
+        Assert.Equal("Playlist: NIGHT DRIVE", Ui(Function() Window.LabelInfo.Text))
+    End Sub
+
+    <Fact>
+    Public Sub Job04_SelectingATrackShowsItsArtist()
+        OpenLatestSongs()
+        SelectRow(5, "ar3")
+        Assert.Equal("Singer and pianist; quiet songs about small towns.", Ui(Function() Window.RichTextBoxArtistTitle.Text))
+        Dim picture As Image = Ui(Function() Window.PictureBoxArtist.Image)
+        Assert.Equal(New Size(128, 128), picture.Size)
+    End Sub
+
+    <Fact>
+    Public Sub Job05_PlayShowsProgressStopAndTheEndStopThePlayer()
+        Dim player As LibVLCSharp.Shared.MediaPlayer = Field("vlcMediaPlayer")
+        OpenLatestSongs()
+        ' Aurora Drive (3:25), by a double-click, then the Stop button.
+        Ui(Sub() Window.ListView1.Items(1).Selected = True)
+        Fire(Window.ListView1, "OnDoubleClick", EventArgs.Empty)
+        WaitFor(Function() player.IsPlaying)
+        Assert.Equal("Northern Lights" & vbCrLf & "Aurora Drive", Ui(Function() Window.LabelTrackInfo.Text))
+        Assert.Equal(205, Ui(Function() Window.ProgressBarTrack.Maximum))
+        WaitFor(Function() Ui(Function() Window.ProgressBarTrack.Value >= 1))
+        Assert.StartsWith("00:03:25" & vbLf & "00:00:0", Ui(Function() Window.LabelTimeData.Text))
+        Ui(Sub() Window.ButtonStop.PerformClick())
+        WaitFor(Function() player.State = LibVLCSharp.Shared.VLCState.Stopped)
+        Assert.True(Ui(Function() Window.ButtonPlay.Enabled))
+
+        ' Polar Night (0:04), by the Play button, played to its end.
+        Ui(Sub() Window.ListView1.Items(3).Selected = True)
+        Ui(Sub() Window.ButtonPlay.PerformClick())
+        WaitFor(Function() player.IsPlaying)
+        Assert.False(Ui(Function() Window.ButtonPlay.Enabled))
+        WaitFor(Function() Ui(Function() Window.ButtonPlay.Enabled AndAlso Not Window.Timer1.Enabled))
+        WaitFor(Function() player.State = LibVLCSharp.Shared.VLCState.Stopped)
+    End Sub
+
+    <Fact>
+    Public Sub Job06_VolumeSliderSetsThePlayersVolume()
+        Dim player As LibVLCSharp.Shared.MediaPlayer = Field("vlcMediaPlayer")
+        OpenLatestSongs()
+        Ui(Sub() Window.ListView1.Items(1).Selected = True)
+        Ui(Sub() Window.ButtonPlay.PerformClick())
+        WaitFor(Function() player.IsPlaying)
+        Ui(Sub() Window.TrackBarValue.Value = 5)
+        WaitFor(Function() player.Volume = 50)
+        Ui(Sub() Window.ButtonStop.PerformClick())
+        WaitFor(Function() player.State = LibVLCSharp.Shared.VLCState.Stopped)
+    End Sub
+
+    Private Shared Function Search(text As String) As TITAN.frmSearch
+        Ui(Sub() Window.TextBoxSearch.Text = text)
+        Fire(Window.TextBoxSearch, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Return WaitFor(Function() Ui(Function() Application.OpenForms.OfType(Of TITAN.frmSearch).FirstOrDefault(Function(f) f.Visible)), 5)
+    End Function
+
+    Private Shared Sub OpenResult(popup As TITAN.frmSearch, text As String)
+        Ui(Sub() popup.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text).Selected = True)
+        Fire(popup.ListView1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
+    End Sub
+
+    <Fact>
+    Public Sub Job07_SearchGroupsResultsAndOpensAPlaylist()
+        Assert.Throws(Of TimeoutException)(Function() Search("ni"))
+        Assert.Throws(Of TimeoutException)(Function() Search("zzzz"))
+
+        Dim popup As TITAN.frmSearch = Search("night")
+        Dim groups = Ui(Function() popup.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Group.Name & ":" & i.Text).ToList)
+        Assert.Equal({"ListViewGroupTrack:Polar Night", "ListViewGroupTrack:Night Train Home", "ListViewGroupPlaylist:Night Drive"}, groups)
+        OpenResult(popup, "Night Drive")
+        WaitFor(Function() Rows().Count = 3)
+        Assert.Equal("NIGHT DRIVE", Ui(Function() Window.LabelInfo.Text))
+        Assert.True(Ui(Function() popup.IsDisposed))
+    End Sub
+
+    <Fact>
+    Public Sub Job08_ArtistShowsNamePictureAndTracks()
+        OpenResult(Search("mira"), "Mira Vale")
+        WaitFor(Function() Rows().Count = 2)
+        Assert.Equal({"1/Paper Lanterns/Mira Vale/Piano/2026-09-20|3:40", "2/Night Train Home/Mira Vale/Piano/2026-11-28|0:06"}, Rows())
+        Assert.Equal("Mira Vale", Ui(Function() Window.LabelInfo.Text))
+        Assert.Equal(New Size(128, 128), Ui(Function() Window.PictureBoxInfo.Image.Size))
+    End Sub
+
+    <Fact>
+    Public Sub Job09_GenerateSimilarSongs()
+        OpenLatestSongs()
+        Click(MenuItemOf(RowMenu(0), "Generate Similar Songs"))
+        WaitFor(Function() Rows().Count = 1)
+        Assert.Equal("1/Rust and Rain/Copper Road/Rock/2026-10-15|4:10", Rows()(0))
+        Assert.Equal("AI: SIMILAR SONGS", Ui(Function() Window.LabelInfo.Text))
+    End Sub
+
+    Private Shared Function LogIn(user As String, password As String) As String
+        Dim dialog As TITAN.frmLogin = Opens(Sub() Window.LoginToolStripMenuItem.PerformClick())
+        ' The dialog offers the login name kept from the last time.
+        Assert.Equal(TITAN.My.MySettings.Default.UserLogin, Ui(Function() dialog.txtLogin.Text))
+        Ui(Sub()
+               dialog.txtLogin.Text = user
+               dialog.txtPass.Text = password
+           End Sub)
+        Return Told(Sub() dialog.Button2.PerformClick())
+    End Function
+
+    <Fact>
+    Public Sub Job10_LoginWelcomesTheUserAndFillsTheUserArea()
+        ' What the user kept at an earlier login comes back.
+        Dim token As String = New TITAN.clsLogin().CheckLogin("demo", "demo123").Split(";"c)(0)
+        Service.Answer("", "CREATE_USER_PLAYLIST▬" & token & "▬Kept playlist▬tr5")
+        Service.Answer("", "ADD_FEATURED_CONTENT▬" & token & "▬pl2▬playlist▬pl: Quiet Hours")
+        Service.Answer("", "ADD_FEATURED_CONTENT▬" & token & "▬ar2▬artist▬Copper Road")
+
+        Assert.Equal("Login error", LogIn("demo", "wrong"))
+        Assert.Equal("User not found", LogIn("nobody", "demo123"))
+        Assert.Equal("Welcome, Demo Listener", LogIn("demo", "demo123"))
+        Assert.Equal(token, TITAN.mdlMain.User_Session_Token)
+        Assert.False(Ui(Function() Window.LoginToolStripMenuItem.Enabled))
+        Dim playlists As TreeNodeCollection = Tree("UserArea").Nodes("Playlists").Nodes
+        WaitFor(Function() Ui(Function() Tree("UserArea").Nodes("Artists").Nodes.Count = 1))
+        Assert.Equal("Kept playlist", Ui(Function() playlists("OwnPlaylists").Nodes(0).Text))
+        Assert.Equal("pl: Quiet Hours", Ui(Function() playlists("PublicPlaylists").Nodes(0).Text))
+        Assert.Equal("ar2", Ui(Function() Tree("UserArea").Nodes("Artists").Nodes(0).Tag))
+        Assert.Equal("demo", TITAN.My.MySettings.Default.UserLogin)
+    End Sub
+
+End Class
