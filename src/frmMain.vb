@@ -204,14 +204,15 @@ Partial Public Class frmMain
         DataReceived(e.Data)
     End Sub
 
+    ' The socket's thread does not wait for the window to tell the user.
     Private Sub onWebSocketError(sender As Object, e As WebSocketSharp.ErrorEventArgs)
         isConnected = False
-        Invoke(Sub() MsgBox("Connection error: " & e.Message))
+        BeginInvoke(Sub() MsgBox("Connection error: " & e.Message))
     End Sub
 
     Private Sub onWebSocketClose(sender As Object, e As CloseEventArgs)
         isConnected = False
-        Invoke(Sub() ToolStripStatusLabel2.Text = "Disconnected from the server")
+        BeginInvoke(Sub() ToolStripStatusLabel2.Text = "Disconnected from the server: " & e.Reason)
     End Sub
 
     ''' <summary>
@@ -720,7 +721,7 @@ Partial Public Class frmMain
             strUUID = sender.tag.tag
             ' The entry is removed from the XML store before the node leaves the tree.
             XML_Remove(strUUID)
-            TreeView1.Nodes.Remove(sender.tag)
+            sender.tag.Remove()
         End If
     End Sub
 
@@ -1256,6 +1257,8 @@ ES:
             ws.Send("CREATE_USER_PLAYLIST▬" & User_Session_Token & "▬" & newfAggPlaylist.txtPlaylistName.Text & "▬" & sender_Tag(0))
 
         End If
+        ' A dialog shown with ShowDialog is not disposed when it closes.
+        newfAggPlaylist.Dispose()
 
 
     End Sub
@@ -1600,6 +1603,7 @@ ES:
             End If
 
         End If
+        newfLogin.Dispose()
 
     End Sub
 
@@ -1669,6 +1673,7 @@ ES:
             'update playlist
             ws.Send("EDIT_USER_PLAYLIST▬" & User_Session_Token & "▬" & dlg.txtPlaylistName.Text & "▬" & sender.tag)
         End If
+        dlg.Dispose()
         TreeView1.ContextMenu = Nothing
     End Sub
 

@@ -44,7 +44,6 @@ Partial Class frmPlaylist
         '
         'Button2
         '
-        Me.Button2.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Button2.Location = New System.Drawing.Point(341, 241)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(75, 23)

@@ -1,7 +1,7 @@
 Public Class frmPlaylist
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        ' Setting None keeps the dialog open despite Save's OK result; "Rock" (4 chars) is
-        ' rejected, "Rock 70s" passes.
+        ' Only a name of six or more characters closes the dialog with OK; "Rock" (4 chars) is
+        ' rejected and the dialog stays open, "Rock 70s" passes.
         If txtPlaylistName.Text.Length < 6 Then
             MsgBox("Playlist name can not be less 6 chars")
             Me.DialogResult = DialogResult.None

@@ -13,7 +13,8 @@ Public Class Jobs
 
     Private Shared Sub OpenLatestSongs()
         OpenNode(Ui(Function() Tree("FastAccess").Nodes("nTopSongs")))
-        WaitFor(Function() Rows().Count = 6)
+        ' The total is the last thing the list's reply does.
+        WaitFor(Function() Rows().Count = 6 AndAlso Ui(Function() Window.ToolStripStatusLabelTimePlay.Text.EndsWith("TRACKS - 6")))
     End Sub
 
     ' Selects a row as a user's click does, and waits for its artist's description.
@@ -171,12 +172,16 @@ Public Class Jobs
                dialog.txtLogin.Text = user
                dialog.txtPass.Text = password
            End Sub)
-        Return Told(Sub() dialog.Button2.PerformClick())
+        Dim refusal As String = Told(Sub() dialog.Button2.PerformClick())
+        ' The click's handler goes on once the message box has closed.
+        Threading.Thread.Sleep(500)
+        Return refusal
     End Function
 
     <Fact>
     Public Sub Job10_LoginWelcomesTheUserAndFillsTheUserArea()
         ' What the user kept at an earlier login comes back.
+        PointAt(Port)
         Dim token As String = New TITAN.clsLogin().CheckLogin("demo", "demo123").Split(";"c)(0)
         Service.Answer("", "CREATE_USER_PLAYLIST▬" & token & "▬Kept playlist▬tr5")
         Service.Answer("", "ADD_FEATURED_CONTENT▬" & token & "▬pl2▬playlist▬pl: Quiet Hours")
@@ -193,6 +198,152 @@ Public Class Jobs
         Assert.Equal("pl: Quiet Hours", Ui(Function() playlists("PublicPlaylists").Nodes(0).Text))
         Assert.Equal("ar2", Ui(Function() Tree("UserArea").Nodes("Artists").Nodes(0).Tag))
         Assert.Equal("demo", TITAN.My.MySettings.Default.UserLogin)
+    End Sub
+
+    <Fact>
+    Public Sub Job11_FavoritesAddListAndRemoveRenumbered()
+        OpenLatestSongs()
+        Assert.Equal("Track was added to favorite list", Told(Sub() MenuItemOf(RowMenu(0), "Save track to FAVORITE").PerformClick()))
+        Told(Sub() MenuItemOf(RowMenu(2), "Save track to FAVORITE").PerformClick())
+        OpenNode(Ui(Function() Tree("FastAccess").Nodes("nFavorite")))
+        WaitFor(Function() Rows().Count = 2)
+        Assert.Equal({"1/Highway Ghost/Copper Road/Rock/2026-12-10|2:58", "2/Night Train Home/Mira Vale/Piano/2026-11-28|0:06"}, Rows())
+
+        Click(MenuItemOf(RowMenu(0), "Remove this track"))
+        WaitFor(Function() Rows().Count = 1)
+        Assert.Equal("1/Night Train Home/Mira Vale/Piano/2026-11-28|0:06", Rows()(0))
+    End Sub
+
+    ' Right-clicks a node of the tree, as a user opens its menu.
+    Private Shared Function NodeMenu(node As TreeNode) As ContextMenu
+        Ui(Sub() Window.TreeView1.SelectedNode = node)
+        Dim spot As Rectangle = Ui(Function() node.Bounds)
+        Fire(Window.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Right, 1, spot.X + 2, spot.Y + 2))
+        Return Ui(Function() Window.TreeView1.ContextMenu)
+    End Function
+
+    ' Saves the playlist dialog under name; returns what the dialog says of a name it refuses.
+    Private Shared Function SavePlaylist(dialog As TITAN.frmPlaylist, name As String) As String
+        Ui(Sub() dialog.txtPlaylistName.Text = name)
+        If name.Length >= 6 Then
+            Press(dialog, "Save")
+            Return Nothing
+        End If
+        Dim refusal As String = Told(Sub() dialog.Button2.PerformClick())
+        ' The click's handler goes on once the message box has closed.
+        Threading.Thread.Sleep(500)
+        Return refusal
+    End Function
+
+    <Fact>
+    Public Sub Job12_OwnPlaylistsCreateAddOpenRemoveEditAndDelete()
+        Dim library As TreeNodeCollection = Ui(Function() Tree("UserArea").Nodes("Playlists").Nodes("OwnPlaylists").Nodes)
+        OpenLatestSongs()
+        Dim dialog As TITAN.frmPlaylist = Opens(Sub() MenuItemOf(RowMenu(0), "Add track to new playlist").PerformClick())
+        Assert.Equal("My playlist - Highway Ghost", Ui(Function() dialog.txtPlaylistName.Text))
+        Assert.Equal("Playlist name can not be less 6 chars", SavePlaylist(dialog, "Road"))
+        SavePlaylist(dialog, "Road trip")
+        Dim node As TreeNode = WaitFor(Function() Ui(Function() library.Cast(Of TreeNode).FirstOrDefault(Function(n) n.Text = "Road trip")))
+
+        Assert.Equal("Track was added successfully!", Told(Sub() MenuItemOf(RowMenu(4), "Road trip").PerformClick()))
+        OpenNode(node)
+        WaitFor(Function() Rows().Count = 2)
+        Assert.Equal("2/Rust and Rain/Copper Road/Rock/2026-10-15|4:10", Rows()(1))
+        Assert.Equal("Remove this track?", Told(Sub() MenuItemOf(RowMenu(0), "Remove track from this playlist").PerformClick(), "Yes"))
+        WaitFor(Function() Rows().Count = 1)
+
+        dialog = Opens(Sub() MenuItemOf(NodeMenu(node), "Edit this playlist").PerformClick())
+        SavePlaylist(dialog, "Long road trip")
+        WaitFor(Function() Ui(Function() node.Text = "Long road trip"))
+        Told(Sub() MenuItemOf(NodeMenu(node), "Remove this playlist").PerformClick(), "Yes")
+        WaitFor(Function() Ui(Function() node.TreeView Is Nothing))
+    End Sub
+
+    Private Shared ReadOnly StoreFile As String = GetType(TITAN.mdlMain).GetField("XML_File", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+
+    <Fact>
+    Public Sub Job13_UserAreaSavesAndRemovesArtistsAndPlaylists()
+        Dim area As TreeNodeCollection = Ui(Function() Tree("UserArea").Nodes)
+        ' Kept by the service: the artist of a track, and a playlist.
+        OpenLatestSongs()
+        SelectRow(2, "ar3")
+        Assert.Equal("ARTIST Mira Vale has been added to User Area", Told(Sub() MenuItemOf(RowMenu(2), "Save ARTIST to USER AREA").PerformClick()))
+        OpenResult(Search("night dr"), "Night Drive")
+        WaitFor(Function() Rows().Count = 3)
+        Assert.Equal("PLAYLIST NIGHT DRIVE has been added to User Area", Told(Sub() MenuItemOf(RowMenu(0), "Save PLAYLIST to USER AREA").PerformClick()))
+        Dim saved As TreeNode = Ui(Function() area("Playlists").Nodes("PublicPlaylists").Nodes.Cast(Of TreeNode).First(Function(n) n.Tag = "pl1"))
+        Told(Sub() MenuItemOf(NodeMenu(saved), "Remove this node").PerformClick(), "Yes")
+        WaitFor(Function() Ui(Function() saved.TreeView Is Nothing))
+
+        ' Kept here: the artist of a popular playlist's track.
+        OpenNode(Ui(Function() Tree("FastAccess").Nodes("nPopularPlayLists")))
+        WaitFor(Function() Rows().Count = 2)
+        Ui(Sub() Window.ListView1.Items(1).Selected = True)
+        Fire(Window.ListView1, "OnDoubleClick", EventArgs.Empty)
+        WaitFor(Function() Rows().Count = 2)
+        SelectRow(0, "ar3")
+        Ui(Sub() area("Artists").Nodes.Clear())
+        Click(MenuItemOf(RowMenu(0), "Save ARTIST to USER AREA"))
+        Dim local As TreeNode = Ui(Function() area("Artists").Nodes(0))
+        Assert.Equal("Mira Vale/ar3/8", Ui(Function() local.Text & "/" & local.Tag & "/" & local.ImageIndex))
+        Assert.Contains("tag=""ar3""", IO.File.ReadAllText(StoreFile))
+        Told(Sub() local.ContextMenu.MenuItems(0).PerformClick(), "Yes")
+        WaitFor(Function() Ui(Function() area("Artists").Nodes.Count = 0))
+        Assert.DoesNotContain("ar3", IO.File.ReadAllText(StoreFile))
+    End Sub
+
+    <Fact>
+    Public Sub Job13_LocalStoreBringsSavedNodesBackAtTheStart()
+        Dim tracks As TreeNodeCollection = Ui(Function() Tree("UserArea").Nodes("Tracks").Nodes)
+        Ui(Sub() TITAN.mdlMain.XML_Write("nTrack", "tr5", "Paper Lanterns"))
+        Ui(Sub() TITAN.mdlMain.XML_Write("nTrack", "tr5", "Paper Lanterns"))
+        Assert.Single(XDocument.Load(StoreFile).Root.Elements)
+        ' What Connected does at the start.
+        Ui(Sub() TITAN.mdlMain.XML_InitFile())
+        Dim node As TreeNode = Ui(Function() tracks(0))
+        Assert.Equal("Paper Lanterns/tr5/nTrack/6", Ui(Function() node.Text & "/" & node.Tag & "/" & node.Name & "/" & node.ImageIndex))
+        Told(Sub() node.ContextMenu.MenuItems(0).PerformClick(), "Yes")
+        WaitFor(Function() Ui(Function() tracks.Count = 0))
+        Assert.Empty(XDocument.Load(StoreFile).Root.Elements)
+    End Sub
+
+    <Fact>
+    Public Sub Job14_MainMenuClearsTheCacheSwitchesTheThemeAndExits()
+        Dim cached As String = IO.Path.Combine(TITAN.mdlMain.CachFolder, "picture")
+        IO.File.WriteAllText(cached, "")
+        Dim question As Form = Opens(Sub() Window.ClearCacheToolStripMenuItem.PerformClick())
+        Assert.StartsWith("The cache stores", Ui(Function() Message(question)))
+        Assert.Equal("The cache has been cleared!", Told(Sub() question.Controls.OfType(Of Button).First(Function(b) b.Text = "Yes").PerformClick()))
+        Assert.False(IO.File.Exists(cached))
+
+        Dim dark As Boolean = Ui(Function() Window.DarkThemeToolStripMenuItem.Checked)
+        Ui(Sub() Window.DarkThemeToolStripMenuItem.PerformClick())
+        Assert.Equal(If(dark, Color.WhiteSmoke, Color.FromArgb(10, 10, 10)), Ui(Function() Window.TreeView1.BackColor))
+        TITAN.My.MySettings.Default.Reload()
+        Assert.Equal(Not dark, TITAN.My.MySettings.Default.DarkTheme)
+
+        Dim frm As TITAN.frmMain = Window
+        frm.Invoke(Sub() frm.ExitToolStripMenuItem.PerformClick())
+        WaitFor(Function() frm.IsDisposed)
+    End Sub
+
+    ''' <summary>
+    ''' Runs last, on a program of its own: its notice stays open, since closing it ends the process.
+    ''' </summary>
+    <Fact>
+    Public Sub Job99_AnObsoleteVersionIsToldToUpdate()
+        Dim data As XElement = XElement.Load(IO.Path.Combine(Root, "stubs", "StandIn.xml"))
+        data.@minVersion = "99.0"
+        Dim file As String = IO.Path.GetTempFileName
+        data.Save(file)
+        StartService(file, 18843)
+        PointAt(18843)
+        Dim before As List(Of Form) = Application.OpenForms.Cast(Of Form).ToList
+        Dim thread As New Threading.Thread(Sub() TITAN.My.MyApplication.Main(New String() {})) With {.IsBackground = True}
+        thread.SetApartmentState(Threading.ApartmentState.STA)
+        thread.Start()
+        Dim notice As Form = WaitFor(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Not before.Contains(f) AndAlso f.Modal))
+        Assert.Equal("Please update to new version.", Message(notice))
     End Sub
 
 End Class
