@@ -913,7 +913,7 @@ ES:
 
     Private Sub PrepareListView(view_ As System.Windows.Forms.View)
         Dim col As String()
-        Dim colWidth As String()
+        Dim colWidth As Integer()
 
         ListView1.Items.Clear()
         ListView1.Columns.Clear()
@@ -926,7 +926,7 @@ ES:
         End If
         ' Widths are matched to captions by position, so captions must be unique. A repeated
         ' caption gets its first occurrence's width.
-        colWidth = New String() {50, 350, 350, 300, 185}
+        colWidth = New Integer() {50, 350, 350, 300, 185}
 
         For Each c As String In col
             ListView1.Columns.Add(c, colWidth(Array.IndexOf(col, c)))

@@ -39,7 +39,7 @@ Public Class MusicService
         secureServer = New HttpServer(IPAddress.Loopback, port, True)
         secureServer.SslConfiguration.ServerCertificate = New X509Certificate2(certificateFile, "")
         secureServer.SslConfiguration.EnabledSslProtocols = SslProtocols.Tls12
-        secureServer.AddWebSocketService(Of Session)("/", Function() New Session With {.Service = Me})
+        secureServer.AddWebSocketService(Of Session)("/", Sub(session) session.Service = Me)
         AddHandler secureServer.OnGet, AddressOf OnPicture
         AddHandler secureServer.OnPost, AddressOf OnLogin
 

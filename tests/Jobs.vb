@@ -54,6 +54,7 @@ Public Class Jobs
     <Fact>
     Public Sub Job02_LatestSongsListsTracksWithTotalTime()
         OpenLatestSongs()
+        Assert.Equal("#:50/SONG:350/ARTIST:350/GENRE:300/OPTIONS:185", Ui(Function() String.Join("/", Window.ListView1.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text & ":" & c.Width))))
         Assert.Equal("1/Highway Ghost/Copper Road//2026-12-10|2:58", Rows()(0))
         Assert.Equal("6/Paper Lanterns/Mira Vale//2026-09-20|3:40", Rows()(5))
         Assert.Equal("TOTAL: TIME - 00:14:23 TRACKS - 6", Ui(Function() Window.ToolStripStatusLabelTimePlay.Text))
