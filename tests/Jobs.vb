@@ -154,6 +154,13 @@ Public Class Jobs
         Assert.Equal({"1/Paper Lanterns/Mira Vale/Piano/2026-09-20|3:40", "2/Night Train Home/Mira Vale/Piano/2026-11-28|0:06"}, Rows())
         Assert.Equal("Mira Vale", Ui(Function() Window.LabelInfo.Text))
         Assert.Equal(New Size(128, 128), Ui(Function() Window.PictureBoxInfo.Image.Size))
+
+        ' The artist of a track, from its menu.
+        OpenLatestSongs()
+        SelectRow(0, "ar2")
+        Click(MenuItemOf(RowMenu(0), "Goto Artist Songs"))
+        WaitFor(Function() Rows().Count = 2 AndAlso Ui(Function() Window.LabelInfo.Text = "Copper Road"))
+        Assert.Equal("1/Rust and Rain/Copper Road/Rock/2026-10-15|4:10", Rows()(0))
     End Sub
 
     <Fact>
@@ -173,10 +180,7 @@ Public Class Jobs
                dialog.txtLogin.Text = user
                dialog.txtPass.Text = password
            End Sub)
-        Dim refusal As String = Told(Sub() dialog.Button2.PerformClick())
-        ' The click's handler goes on once the message box has closed.
-        Threading.Thread.Sleep(500)
-        Return refusal
+        Return Told(Sub() dialog.Button2.PerformClick())
     End Function
 
     <Fact>
@@ -230,10 +234,7 @@ Public Class Jobs
             Press(dialog, "Save")
             Return Nothing
         End If
-        Dim refusal As String = Told(Sub() dialog.Button2.PerformClick())
-        ' The click's handler goes on once the message box has closed.
-        Threading.Thread.Sleep(500)
-        Return refusal
+        Return Told(Sub() dialog.Button2.PerformClick())
     End Function
 
     <Fact>

@@ -168,6 +168,8 @@ Public Module Running
         Dim box As Form = Opens(work)
         Dim text As String = Ui(Function() Message(box))
         Press(box, button)
+        ' The code that showed the message box goes on once it has closed.
+        Thread.Sleep(500)
         Return text
     End Function
 
