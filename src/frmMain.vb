@@ -319,11 +319,12 @@ Partial Public Class frmMain
                 VView.MediaPlayer.AspectRatio = "6:1"
                 AddHandler vlcMediaPlayer.EndReached, AddressOf PlayerEndReached
                 PictureBoxSpectrum.Controls.Add(VView)
-                ' VView is made square and shifted 221 pixels up inside PictureBoxSpectrum, so the
-                ' parent clips it and only part of the spectrum stays visible.
+                ' VView is made square and shifted up inside PictureBoxSpectrum, so the parent clips
+                ' it and only part of the spectrum stays visible: the 6:1 picture's lower edge, seven
+                ' twelfths of the square down, sits at the strip's foot.
                 VView.Width = PictureBoxSpectrum.Width - 1
                 VView.Height = VView.Width
-                VView.Location = New Point(1, -221)
+                VView.Location = New Point(1, PictureBoxSpectrum.Height - VView.Height * 7 \ 12)
                 VView.Visible = True
                 Connected()
             Case "GET_TOP_LIST"

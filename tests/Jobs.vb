@@ -35,6 +35,9 @@ Public Class Jobs
         Dim view As LibVLCSharp.WinForms.VideoView = Ui(Function() frm.PictureBoxSpectrum.Controls(0))
         Assert.Same(Field("vlcMediaPlayer"), view.MediaPlayer)
         Assert.NotEqual(0UI, view.MediaPlayer.XWindow)
+        ' The 6:1 picture in the middle of the square view ends at the strip's foot.
+        Dim strip As Integer = Ui(Function() frm.PictureBoxSpectrum.Height)
+        Assert.InRange(view.Top + view.Height \ 2 + view.Height \ 12, strip - strip \ 10, strip + strip \ 10)
         Assert.Equal(8, Ui(Function() frm.TrackBarValue.Value))
         Assert.True(IO.Directory.Exists(TITAN.mdlMain.CachFolder))
         Assert.Equal(TITAN.My.MySettings.Default.DarkTheme, Ui(Function() frm.DarkThemeToolStripMenuItem.Checked))
