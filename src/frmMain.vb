@@ -1212,6 +1212,12 @@ ES:
 
     End Sub
 
+    Private Sub ListView1_MouseDown(sender As Object, e As MouseEventArgs) Handles ListView1.MouseDown
+        ' Mono pops up the context menu right after the right button's press, before MouseUp, so
+        ' the menu is built on the press too.
+        If e.Button <> MouseButtons.Left Then ListView1_MouseUp(sender, e)
+    End Sub
+
     Private Sub on_SaveContextMenu(ByVal sender As Object, ByVal e As System.EventArgs)
 
         ' Tag layout is "id;type;name", AddItemToTreeView's three arguments.
@@ -1662,6 +1668,12 @@ ES:
         End If
     End Sub
 
+
+    Private Sub TreeView1_MouseDown(sender As Object, e As MouseEventArgs) Handles TreeView1.MouseDown
+        ' Mono pops up the context menu right after the right button's press, before
+        ' NodeMouseClick, so the menu is built on the press too.
+        If e.Button = MouseButtons.Right Then TreeView1_NodeMouseClick(sender, New TreeNodeMouseClickEventArgs(TreeView1.GetNodeAt(e.X, e.Y), e.Button, e.Clicks, e.X, e.Y))
+    End Sub
 
     Private Sub onEditOwnPlaylist(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim dlg As New frmPlaylist

@@ -222,11 +222,12 @@ Public Class Jobs
         Assert.Equal("1/Night Train Home/Mira Vale/Piano/2026-11-28|0:06", Rows()(0))
     End Sub
 
-    ' Right-clicks a node of the tree, as a user opens its menu.
-    Private Shared Function NodeMenu(node As TreeNode) As ContextMenu
-        Ui(Sub() Window.TreeView1.SelectedNode = node)
+    ' Right-clicks a node of the tree, selected first unless told otherwise, and returns the tree's
+    ' menu as Mono pops it up: after the button's press, before NodeMouseClick.
+    Private Shared Function NodeMenu(node As TreeNode, Optional selected As Boolean = True) As ContextMenu
+        If selected Then Ui(Sub() Window.TreeView1.SelectedNode = node)
         Dim spot As Rectangle = Ui(Function() node.Bounds)
-        Fire(Window.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Right, 1, spot.X + 2, spot.Y + 2))
+        Fire(Window.TreeView1, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, spot.X + 2, spot.Y + 2, 0))
         Return Ui(Function() Window.TreeView1.ContextMenu)
     End Function
 
@@ -257,6 +258,10 @@ Public Class Jobs
         Assert.Equal("Remove this track?", Told(Sub() MenuItemOf(RowMenu(0), "Remove track from this playlist").PerformClick(), "Yes"))
         WaitFor(Function() Rows().Count = 1)
 
+        ' A node that is not selected gets no menu, not even the one built before.
+        NodeMenu(node)
+        Ui(Sub() Window.TreeView1.SelectedNode = node.Parent)
+        Assert.Null(NodeMenu(node, False))
         dialog = Opens(Sub() MenuItemOf(NodeMenu(node), "Edit this playlist").PerformClick())
         SavePlaylist(dialog, "Long road trip")
         WaitFor(Function() Ui(Function() node.Text = "Long road trip"))

@@ -189,13 +189,14 @@ Public Module Running
     End Function
 
     ''' <summary>
-    ''' Right-clicks row index of the main list, and returns the context menu it builds.
+    ''' Right-clicks row index of the main list, and returns its context menu as Mono pops it up:
+    ''' after the button's press, before MouseUp.
     ''' </summary>
     Public Function RowMenu(index As Integer) As ContextMenu
         Dim lst As ListView = Window.ListView1
         Dim spot As Rectangle = Ui(Function() lst.Items(index).Bounds)
         Ui(Sub() lst.Items(index).Selected = True)
-        Fire(lst, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, spot.X + 5, spot.Y + spot.Height \ 2, 0))
+        Fire(lst, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, spot.X + 5, spot.Y + spot.Height \ 2, 0))
         Return Ui(Function() lst.ContextMenu)
     End Function
 
