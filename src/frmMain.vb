@@ -1220,9 +1220,10 @@ ES:
 
     Private Sub on_SaveContextMenu(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        ' Tag layout is "id;type;name", AddItemToTreeView's three arguments.
+        ' Tag layout is "id;type;name", AddItemToTreeView's three arguments. The menu is built on the
+        ' right button's press, before the pressed row's author info arrives, so the id is read now.
         Dim strTag() As String = sender.tag.split(";")
-        AddItemToTreeView(strTag(0), strTag(1), strTag(2))
+        AddItemToTreeView(RichTextBoxArtistTitle.Tag, strTag(1), strTag(2))
 
     End Sub
 
@@ -1236,7 +1237,9 @@ ES:
             strTrackName = LabelInfo.Text
 
         ElseIf sender.name = "artist" Then
-            ' Reads the third column of the first selected row.
+            ' Reads the first selected row: its artist's id from the author info, its name from the
+            ' third column.
+            sender.tag = RichTextBoxArtistTitle.Tag
             strTrackName = ListView1.SelectedItems(0).SubItems(2).Text
 
 
@@ -1328,7 +1331,8 @@ ES:
         ListView1.Items.Clear()
 
 
-        ws.Send("GET_ARTIST_DESC▬" & sender.Tag)
+        ' The selected row's artist, from its author info.
+        ws.Send("GET_ARTIST_DESC▬" & RichTextBoxArtistTitle.Tag)
 
     End Sub
 

@@ -158,12 +158,14 @@ Public Class Jobs
         Assert.Equal("Mira Vale", Ui(Function() Window.LabelInfo.Text))
         Assert.Equal(New Size(128, 128), Ui(Function() Window.PictureBoxInfo.Image.Size))
 
-        ' The artist of a track, from its menu.
+        ' The artist of a track, from the menu of a row that the right button selects.
         OpenLatestSongs()
         SelectRow(0, "ar2")
-        Click(MenuItemOf(RowMenu(0), "Goto Artist Songs"))
-        WaitFor(Function() Rows().Count = 2 AndAlso Ui(Function() Window.LabelInfo.Text = "Copper Road"))
-        Assert.Equal("1/Rust and Rain/Copper Road/Rock/2026-10-15|4:10", Rows()(0))
+        Dim menu As ContextMenu = RowMenu(1)
+        SelectRow(1, "ar1")
+        Click(MenuItemOf(menu, "Goto Artist Songs"))
+        WaitFor(Function() Rows().Count = 2 AndAlso Ui(Function() Window.LabelInfo.Text = "Northern Lights"))
+        Assert.Equal("1/Polar Night/Northern Lights/Electronic/2026-11-02|0:04", Rows()(0))
     End Sub
 
     <Fact>
@@ -276,8 +278,11 @@ Public Class Jobs
         Dim area As TreeNodeCollection = Ui(Function() Tree("UserArea").Nodes)
         ' Kept by the service: the artist of a track, and a playlist.
         OpenLatestSongs()
+        SelectRow(0, "ar2")
+        Dim menu As ContextMenu = RowMenu(2)
         SelectRow(2, "ar3")
-        Assert.Equal("ARTIST Mira Vale has been added to User Area", Told(Sub() MenuItemOf(RowMenu(2), "Save ARTIST to USER AREA").PerformClick()))
+        Assert.Equal("ARTIST Mira Vale has been added to User Area", Told(Sub() MenuItemOf(menu, "Save ARTIST to USER AREA").PerformClick()))
+        Assert.Equal("ar3", Ui(Function() area("Artists").LastNode.Tag))
         OpenResult(Search("night dr"), "Night Drive")
         WaitFor(Function() Rows().Count = 3)
         Assert.Equal("PLAYLIST NIGHT DRIVE has been added to User Area", Told(Sub() MenuItemOf(RowMenu(0), "Save PLAYLIST to USER AREA").PerformClick()))
@@ -288,18 +293,20 @@ Public Class Jobs
         ' Kept here: the artist of a popular playlist's track.
         OpenNode(Ui(Function() Tree("FastAccess").Nodes("nPopularPlayLists")))
         WaitFor(Function() Rows().Count = 2)
-        Ui(Sub() Window.ListView1.Items(1).Selected = True)
+        Ui(Sub() Window.ListView1.Items(0).Selected = True)
         Fire(Window.ListView1, "OnDoubleClick", EventArgs.Empty)
-        WaitFor(Function() Rows().Count = 2)
-        SelectRow(0, "ar3")
+        WaitFor(Function() Rows().Count = 3)
+        SelectRow(0, "ar1")
         Ui(Sub() area("Artists").Nodes.Clear())
-        Click(MenuItemOf(RowMenu(0), "Save ARTIST to USER AREA"))
+        menu = RowMenu(2)
+        SelectRow(2, "ar2")
+        Click(MenuItemOf(menu, "Save ARTIST to USER AREA"))
         Dim local As TreeNode = Ui(Function() area("Artists").Nodes(0))
-        Assert.Equal("Mira Vale/ar3/8", Ui(Function() local.Text & "/" & local.Tag & "/" & local.ImageIndex))
-        Assert.Contains("tag=""ar3""", IO.File.ReadAllText(StoreFile))
+        Assert.Equal("Copper Road/ar2/8", Ui(Function() local.Text & "/" & local.Tag & "/" & local.ImageIndex))
+        Assert.Contains("tag=""ar2""", IO.File.ReadAllText(StoreFile))
         Told(Sub() local.ContextMenu.MenuItems(0).PerformClick(), "Yes")
         WaitFor(Function() Ui(Function() area("Artists").Nodes.Count = 0))
-        Assert.DoesNotContain("ar3", IO.File.ReadAllText(StoreFile))
+        Assert.DoesNotContain("ar2", IO.File.ReadAllText(StoreFile))
     End Sub
 
     <Fact>

@@ -190,13 +190,13 @@ Public Module Running
 
     ''' <summary>
     ''' Right-clicks row index of the main list, and returns its context menu as Mono pops it up:
-    ''' after the button's press, before MouseUp.
+    ''' after the button's press, which raises MouseDown and then selects the row, before MouseUp.
     ''' </summary>
     Public Function RowMenu(index As Integer) As ContextMenu
         Dim lst As ListView = Window.ListView1
         Dim spot As Rectangle = Ui(Function() lst.Items(index).Bounds)
-        Ui(Sub() lst.Items(index).Selected = True)
         Fire(lst, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, spot.X + 5, spot.Y + spot.Height \ 2, 0))
+        Ui(Sub() lst.Items(index).Selected = True)
         Return Ui(Function() lst.ContextMenu)
     End Function
 
