@@ -1155,7 +1155,7 @@ ES:
 
                             ' Removal is offered only while the selected node sits under
                             ' OwnPlaylists; Name carries that playlist's tag.
-                            If TreeView1.SelectedNode.Parent.Name = "OwnPlaylists" Then
+                            If TreeView1.SelectedNode.Parent?.Name = "OwnPlaylists" Then
                                 newContextMenu = ListView1.ContextMenu.MenuItems.Add("Remove track from this playlist", AddressOf on_RemoveTrackFromPlaylistContextMenu)
                                 newContextMenu.Name = TreeView1.SelectedNode.Tag
                                 newContextMenu.Tag = current_item.Tag.ToString
@@ -1642,6 +1642,7 @@ ES:
             Dim mi As MenuItem
             Dim aNode As TreeNode = TreeView1.GetNodeAt(e.X, e.Y)
             If (aNode Is Nothing) Then
+                TreeView1.ContextMenu = Nothing
                 Exit Sub
             End If
             ' Menus act only on the selected node; clearing here keeps a menu left from an earlier
@@ -1651,6 +1652,7 @@ ES:
                 Exit Sub
             End If
             If aNode.Parent Is Nothing Then
+                TreeView1.ContextMenu = Nothing
                 Exit Sub
             End If
             ' Rebuilt on every right click. Items keep the node text in Name for prompts and the

@@ -259,11 +259,16 @@ Public Class Jobs
         Assert.Equal("2/Rust and Rain/Copper Road/Rock/2026-10-15|4:10", Rows()(1))
         Assert.Equal("Remove this track?", Told(Sub() MenuItemOf(RowMenu(0), "Remove track from this playlist").PerformClick(), "Yes"))
         WaitFor(Function() Rows().Count = 1)
+        ' With a root node selected, the row's menu offers no removal.
+        Ui(Sub() Window.TreeView1.SelectedNode = Tree("UserArea"))
+        Assert.Null(MenuItemOf(RowMenu(0), "Remove track from this playlist"))
 
-        ' A node that is not selected gets no menu, not even the one built before.
+        ' A node that is not selected gets no menu, not even the one built before; nor does a root.
         NodeMenu(node)
         Ui(Sub() Window.TreeView1.SelectedNode = node.Parent)
         Assert.Null(NodeMenu(node, False))
+        NodeMenu(node)
+        Assert.Null(NodeMenu(Ui(Function() Tree("UserArea"))))
         dialog = Opens(Sub() MenuItemOf(NodeMenu(node), "Edit this playlist").PerformClick())
         SavePlaylist(dialog, "Long road trip")
         WaitFor(Function() Ui(Function() node.Text = "Long road trip"))
