@@ -1340,8 +1340,9 @@ ES:
         Dim msgresult As MsgBoxResult
         msgresult = MsgBox("The cache stores graphic elements to speed up their reuse. " & vbNewLine & "Are you sure you want to clean it?", MsgBoxStyle.YesNo) 'lingua
         If msgresult = MsgBoxResult.Yes Then
-            ' The wildcard removes files in the cache folder only; subfolders stay.
-            Kill(CachFolder & "\*.*")
+            ' The wildcard removes files in the cache folder only; subfolders stay. Kill throws when
+            ' nothing matches, as in an empty cache.
+            If Dir(CachFolder & "\*.*") <> "" Then Kill(CachFolder & "\*.*")
             MsgBox("The cache has been cleared!") 'lingua
         End If
     End Sub

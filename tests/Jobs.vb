@@ -337,6 +337,8 @@ Public Class Jobs
         Assert.StartsWith("The cache stores", Ui(Function() Message(question)))
         Assert.Equal("The cache has been cleared!", Told(Sub() question.Controls.OfType(Of Button).First(Function(b) b.Text = "Yes").PerformClick()))
         Assert.False(IO.File.Exists(cached))
+        question = Opens(Sub() Window.ClearCacheToolStripMenuItem.PerformClick())
+        Assert.Equal("The cache has been cleared!", Told(Sub() question.Controls.OfType(Of Button).First(Function(b) b.Text = "Yes").PerformClick()))
 
         Dim dark As Boolean = Ui(Function() Window.DarkThemeToolStripMenuItem.Checked)
         Ui(Sub() Window.DarkThemeToolStripMenuItem.PerformClick())
