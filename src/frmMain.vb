@@ -630,6 +630,8 @@ Partial Public Class frmMain
 
             Case "SEARCH_BY_NAME"
 
+                ' The answer replaces the results that the popup may still hold from the last search.
+                frmSearch.ListView1.Items.Clear()
                 ' An empty payload leaves before LoadXml, which would throw on an empty string.
                 ' This also skips the shared refresh at the end.
                 If m(1).Count = 0 Then Exit Sub

@@ -141,7 +141,11 @@ Public Class Jobs
         Assert.Throws(Of TimeoutException)(Function() Search("ni"))
         Assert.Throws(Of TimeoutException)(Function() Search("zzzz"))
 
-        Dim popup As TITAN.frmSearch = Search("night")
+        ' A search while the popup is open shows its own results alone.
+        Dim popup As TITAN.frmSearch = Search("aurora")
+        Assert.Equal("Aurora Drive", Ui(Function() popup.ListView1.Items(0).Text))
+        Search("night")
+        WaitFor(Function() Ui(Function() popup.ListView1.Items.ContainsKey("nPlaylist")))
         Dim groups = Ui(Function() popup.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Group.Name & ":" & i.Text).ToList)
         Assert.Equal({"ListViewGroupTrack:Polar Night", "ListViewGroupTrack:Night Train Home", "ListViewGroupPlaylist:Night Drive"}, groups)
         OpenResult(popup, "Night Drive")
