@@ -60,7 +60,8 @@ Public Class Jobs
         Assert.Equal("#:50/SONG:350/ARTIST:350/GENRE:300/OPTIONS:185", Ui(Function() String.Join("/", Window.ListView1.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text & ":" & c.Width))))
         Assert.Equal("1/Highway Ghost/Copper Road//2026-12-10|2:58", Rows()(0))
         Assert.Equal("6/Paper Lanterns/Mira Vale//2026-09-20|3:40", Rows()(5))
-        Assert.Equal("TOTAL: TIME - 00:14:23 TRACKS - 6", Ui(Function() Window.ToolStripStatusLabelTimePlay.Text))
+        ' Every later reply, such as the first row's artist, blanks the total while it sums it again.
+        Assert.Equal("TOTAL: TIME - 00:14:23 TRACKS - 6", WaitFor(Function() Ui(Function() If(Window.ToolStripStatusLabelTimePlay.Text = "", Nothing, Window.ToolStripStatusLabelTimePlay.Text))))
     End Sub
 
     <Fact>
