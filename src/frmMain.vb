@@ -14,11 +14,9 @@ Imports System.Net.NetworkInformation
 Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports drop = System.Windows.Forms
 Imports System.Xml
 Imports LibVLCSharp.WinForms
 Imports Microsoft.VisualBasic.PowerPacks
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Window
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Security.Cryptography
 Imports System.Media
