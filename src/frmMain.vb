@@ -683,10 +683,10 @@ Partial Public Class frmMain
 
                 ' The search popup is placed under the search box, with its vertical position
                 ' offset by Panel4's screen Y.
-                Dim vvv As Rectangle = TextBoxSearch.Bounds
+                Dim searchBounds As Rectangle = TextBoxSearch.Bounds
                 Dim tl = Panel4.PointToScreen(Point.Empty)
 
-                frmSearch.Location = New Point(vvv.Left, vvv.Bottom + tl.Y)
+                frmSearch.Location = New Point(searchBounds.Left, searchBounds.Bottom + tl.Y)
                 frmSearch.Show()
         End Select
         ' The path label and total list time are recomputed after every handler, except those that
@@ -1372,44 +1372,41 @@ ES:
         ' Flipping Checked raises CheckedChanged, which does the actual switch.
         DarkThemeToolStripMenuItem.Checked = (Not DarkThemeToolStripMenuItem.Checked)
     End Sub
-    ''' <summary>
-    ''' ControlsBackColor is used as the foreground colour of the controls.
-    ''' </summary>
     Private Sub ChangeTheme()
         Dim BackColor As Color = Color.FromArgb(10, 10, 10)
-        Dim ControlsBackColor As Color = Color.WhiteSmoke
+        Dim ControlsForeColor As Color = Color.WhiteSmoke
 
         If DarkThemeToolStripMenuItem.Checked = True Then
             BackColor = Color.FromArgb(10, 10, 10)
-            ControlsBackColor = Color.WhiteSmoke
+            ControlsForeColor = Color.WhiteSmoke
         Else
             BackColor = Color.WhiteSmoke
-            ControlsBackColor = Color.Black
+            ControlsForeColor = Color.Black
         End If
         Me.BackColor = BackColor
         MenuStrip1.BackColor = BackColor
-        MenuStrip1.ForeColor = ControlsBackColor
+        MenuStrip1.ForeColor = ControlsForeColor
         TreeView1.BackColor = BackColor
-        TreeView1.ForeColor = ControlsBackColor
+        TreeView1.ForeColor = ControlsForeColor
         ' Needs a first root node with at least four children, or the index lookups throw.
-        TreeView1.Nodes(0).ForeColor = ControlsBackColor
-        TreeView1.Nodes(0).Nodes(0).ForeColor = ControlsBackColor
-        TreeView1.Nodes(0).Nodes(1).ForeColor = ControlsBackColor
-        TreeView1.Nodes(0).Nodes(2).ForeColor = ControlsBackColor
-        TreeView1.Nodes(0).Nodes(3).ForeColor = ControlsBackColor
+        TreeView1.Nodes(0).ForeColor = ControlsForeColor
+        TreeView1.Nodes(0).Nodes(0).ForeColor = ControlsForeColor
+        TreeView1.Nodes(0).Nodes(1).ForeColor = ControlsForeColor
+        TreeView1.Nodes(0).Nodes(2).ForeColor = ControlsForeColor
+        TreeView1.Nodes(0).Nodes(3).ForeColor = ControlsForeColor
         Panel1.BackColor = BackColor
         Panel3.BackColor = BackColor
-        Panel3.ForeColor = ControlsBackColor
+        Panel3.ForeColor = ControlsForeColor
         Panel4.BackColor = BackColor
-        Label1.ForeColor = ControlsBackColor
-        ButtonSearch.ForeColor = ControlsBackColor
+        Label1.ForeColor = ControlsForeColor
+        ButtonSearch.ForeColor = ControlsForeColor
         StatusStrip1.BackColor = BackColor
-        StatusStrip1.ForeColor = ControlsBackColor
+        StatusStrip1.ForeColor = ControlsForeColor
         Panel2.BackColor = BackColor
         RichTextBoxArtistTitle.BackColor = BackColor
-        RichTextBoxArtistTitle.ForeColor = ControlsBackColor
+        RichTextBoxArtistTitle.ForeColor = ControlsForeColor
         ListView1.BackColor = BackColor
-        ListView1.ForeColor = ControlsBackColor
+        ListView1.ForeColor = ControlsForeColor
         SplitContainerMain.BackColor = BackColor
 
     End Sub
