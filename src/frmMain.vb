@@ -334,8 +334,6 @@ Partial Public Class frmMain
 
                 Dim i As Integer = 0
 
-                Dim listMusic As New List(Of ListMusicData)
-
                 For Each xnData As XmlNode In xnList
 
                     i += 1
@@ -434,8 +432,6 @@ Partial Public Class frmMain
 
                 Dim xnDat As XmlNode = conResponse.SelectSingleNode("//dat")
                 Dim xnList As XmlNodeList = conResponse.SelectNodes("//dat/rec")
-
-                Dim listMusic As New List(Of ListMusicData)
 
                 For Each xnData As XmlNode In xnList
 
@@ -570,8 +566,6 @@ Partial Public Class frmMain
                 xn.LoadXml(m(1))
 
                 Dim xnList As XmlNodeList = xn.SelectNodes("//dat/rec")
-                Dim nodeItem As TreeNode = Nothing
-                Dim nodes As TreeNodeCollection = TreeView1.Nodes("FastAccess").Nodes("nFavorite").Nodes
 
                 For Each xnData As XmlNode In xnList
                     Dim lsviItem As ListViewItem = ListView1.Items.Add(ListView1.Items.Count + 1)
@@ -613,8 +607,6 @@ Partial Public Class frmMain
 
                 Dim xnList As XmlNodeList = conRes.SelectNodes("//dat/rec")
 
-                Dim listMusic As New List(Of ListMusicData)
-
                 For Each xnData As XmlNode In xnList
                     Dim lsviItem As ListViewItem = ListView1.Items.Add(ListView1.Items.Count + 1)
                     lsviItem.Tag = xnData("uid").InnerText
@@ -624,7 +616,7 @@ Partial Public Class frmMain
                     lsviItem.SubItems.Add(xnData("gnr").InnerText)
                 Next
 
-                If ListView1.Items.Count > 0 Then ListView1.Items(0).Selected = ListView1.Items.Count > 0
+                If ListView1.Items.Count > 0 Then ListView1.Items(0).Selected = True
 
             Case "SEARCH_BY_NAME"
 
@@ -1415,7 +1407,7 @@ ES:
 
         ' Fills a share of the width equal to Value over Maximum, e.g. Value 30, Maximum 120,
         ' Width 200 gives a 50 pixel bar.
-        Dim rec As New RectangleF(0, 0, CSng(sender.Value / sender.Maximum) * CSng(sender.Width - 0), sender.Height - 0)
+        Dim rec As New RectangleF(0, 0, CSng(sender.Value / sender.Maximum) * CSng(sender.Width), sender.Height)
         e.Graphics.FillRectangle(ProgressBar_BackColor, rec)
 
     End Sub
@@ -1569,9 +1561,7 @@ ES:
     Private Sub TimerPing_Tick(sender As Object, e As EventArgs) Handles TimerPing.Tick
 
         ' Ping only when a socket exists and is open; otherwise the tick does nothing.
-        Dim check_if_websocket_is_alive As Integer = If(ws Is Nothing OrElse Not ws.IsAlive, 0, 1)
-
-        If check_if_websocket_is_alive Then
+        If ws IsNot Nothing AndAlso ws.IsAlive Then
             ws.Ping()
         End If
     End Sub

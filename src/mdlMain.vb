@@ -92,6 +92,3 @@ Public Structure MusicItemType
     Public Artist As String
     Public Type As EnumMusicTypes
 End Structure
-
-Public Class ListMusicData
-End Class
