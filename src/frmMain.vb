@@ -928,7 +928,7 @@ ES:
 
     Private Sub RefreshPathString()
         Dim str As String = ""
-        If TreeView1.SelectedNode IsNot Nothing Then str &= TreeView1.SelectedNode.FullPath.ToString
+        If TreeView1.SelectedNode IsNot Nothing Then str &= TreeView1.SelectedNode.FullPath
         ToolStripStatusLabelPath.Text = "CURRENT PATH: " & str.ToUpper
     End Sub
 
@@ -981,7 +981,7 @@ ES:
     End Sub
 
     ''' <summary>
-    ''' type_ selects the branch: 0 is a track, 1 an artist, 2 a public playlist. Each new node is
+    ''' type_ selects the branch: TRACK, ARTIST or PLAYLIST (a public playlist). Each new node is
     ''' saved with XML_Write.
     ''' </summary>
     Friend Sub AddItemToTreeView(ByVal id_ As String, ByVal type_ As String, ByVal name_ As String)
@@ -992,7 +992,7 @@ ES:
         ' written.
         If FindNodeByTag(TreeView1.Nodes, id_) = True Then Beep() : Exit Sub
         tr = Nothing
-        If type_ = 2 Then
+        If type_ = EnumMusicTypes.PLAYLIST Then
             tr = TreeView1.Nodes("UserArea").Nodes("Playlists").Nodes("PublicPlaylists").Nodes.Add(name_)
             tr.Name = "nPlaylist"
             ' Name and Tag must be set before XML_Write, which stores them.
@@ -1001,7 +1001,7 @@ ES:
             tr.EnsureVisible()
             tr.ImageIndex = 7
             tr.SelectedImageIndex = tr.ImageIndex
-        ElseIf type_ = 0 Then
+        ElseIf type_ = EnumMusicTypes.TRACK Then
             tr = TreeView1.Nodes("UserArea").Nodes("Tracks").Nodes.Add(name_)
             tr.Name = "nTrack"
             tr.Tag = id_
@@ -1009,7 +1009,7 @@ ES:
             tr.EnsureVisible()
             tr.ImageIndex = 6
             tr.SelectedImageIndex = tr.ImageIndex
-        ElseIf type_ = 1 Then
+        ElseIf type_ = EnumMusicTypes.ARTIST Then
             tr = TreeView1.Nodes("UserArea").Nodes("Artists").Nodes.Add(name_)
             tr.Name = "nArtist"
             tr.Tag = id_
